@@ -3,8 +3,6 @@
 ' Usage: MakeRes <markup file> <.res file>. In the markup file a line "#@ offset size" starts a chunk:
 ' the text up to the next such line, padded with spaces at the end of its last line but one to exactly size bytes.
 ' Lines before the first chunk are comments; the bytes between chunks are spaces.
-Imports System.IO
-Imports System.Text
 
 Module MakeRes
     Sub Main(args As String())
