@@ -13,8 +13,8 @@ Namespace ASP
             Me.AppRelativeVirtualPath = "~/admin/CurrencyDictionarydelete.aspx"
             ' The string resource and the file-dependency list are built once and shared by every
             ' instance of this page through the shared fields.
-            If (Not (ASP.CurrencyDictionarydelete.__initialized)) Then
-                ASP.CurrencyDictionarydelete.__stringResource = Me.ReadStringResource()
+            If Not __initialized Then
+                __stringResource = Me.ReadStringResource()
                 ' String(5) declares six slots, indices 0 to 5, one per dependency.
                 Dim dependencies As String() = New String(5) {}
                 dependencies(0) = "~/admin/CurrencyDictionarydelete.aspx"
@@ -23,8 +23,8 @@ Namespace ASP
                 dependencies(3) = "~/admin/masterpage.master"
                 dependencies(4) = "~/admin/masterpage.master.vb"
                 dependencies(5) = "~/admin/CurrencyDictionarydelete.aspx.vb"
-                ASP.CurrencyDictionarydelete.__fileDependencies = Me.GetWrappedFileDependencies(dependencies)
-                ASP.CurrencyDictionarydelete.__initialized = True
+                __fileDependencies = Me.GetWrappedFileDependencies(dependencies)
+                __initialized = True
             End If
             ' ScriptTimeout is in seconds, so 30,000,000 is about 347 days.
             Me.Server.ScriptTimeout = 30000000
@@ -76,7 +76,7 @@ Namespace ASP
             ' same set that is shown. A composite key arrives as a string array and is joined with
             ' commas, so {"3","7"} becomes "3,7". A single key is converted to text as it stands.
             For Each RecKey In CurrencyDictionary_delete.RecKeys
-                If (IsArray(RecKey)) Then
+                If IsArray(RecKey) Then
                     sKey = String.Join(",", CType(RecKey, String()))
                 Else
                     sKey = Convert.ToString(RecKey)
@@ -109,8 +109,8 @@ Namespace ASP
 
             ' RecCnt starts at zero here and counts only the rows actually read below.
             CurrencyDictionary_delete.RecCnt = 0
-            While (CurrencyDictionary_delete.Recordset.Read())
-                CurrencyDictionary_delete.RecCnt = (CurrencyDictionary_delete.RecCnt + 1)
+            While CurrencyDictionary_delete.Recordset.Read()
+                CurrencyDictionary_delete.RecCnt += 1
 
                 ' Set row properties
                 CurrencyDictionary.ResetAttrs()
@@ -188,7 +188,7 @@ Namespace ASP
             ' The page body is placed into the master page's "Content" placeholder and rendered by
             ' __RenderContent.
             Me.AddContentTemplate("Content", New System.Web.UI.CompiledTemplateBuilder(AddressOf Me.__BuildControlContent))
-            Dim parser As System.Web.UI.IParserAccessor = CType(__ctrl, System.Web.UI.IParserAccessor)
+            Dim parser As System.Web.UI.IParserAccessor = __ctrl
             parser.AddParsedSubObject(New System.Web.UI.LiteralControl(vbCrLf))
         End Sub
 
@@ -197,9 +197,9 @@ Namespace ASP
             MyBase.FrameworkInitialize()
             ' The string resource pointer has to be set before the control tree is built and
             ' rendered, because rendering reads markup from it.
-            Me.SetStringResourcePointer(ASP.CurrencyDictionarydelete.__stringResource, 0)
+            Me.SetStringResourcePointer(__stringResource, 0)
             Me.__BuildControlTree(Me)
-            Me.AddWrappedFileDependencies(ASP.CurrencyDictionarydelete.__fileDependencies)
+            Me.AddWrappedFileDependencies(__fileDependencies)
         End Sub
 
         <System.Diagnostics.DebuggerNonUserCodeAttribute()> _
